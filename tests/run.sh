@@ -20,10 +20,7 @@ log=$(mktemp)
 MONO_IOMAP=all xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net472/xunit.console.exe" \
   "$root/tests/bin/Debug/net48/MODHRATNDREGS.Tests.dll" -noappdomain -parallel none | tee "$log"
 status=${PIPESTATUS[0]}
-total=$(grep -o 'Total: [0-9]*' "$log" | tail -1 | grep -o '[0-9]*')
-failed=$(grep -o 'Failed: [0-9]*' "$log" | tail -1 | grep -o '[0-9]*')
-errors=$(grep -o 'Errors: [0-9]*' "$log" | tail -1 | grep -o '[0-9]*')
-skipped=$(grep -o 'Skipped: [0-9]*' "$log" | tail -1 | grep -o '[0-9]*')
+read -r total errors failed skipped < <(grep -o 'Total: [0-9]*, Errors: [0-9]*, Failed: [0-9]*, Skipped: [0-9]*' "$log" | tail -1 | tr -cs '0-9' ' ')
 rm -f "$log"
 [ -n "$total" ] || { echo "tests: no summary from the runner"; exit 1; }
 echo "$((total - failed - errors - skipped)) passed, $((failed + errors)) failed, $skipped skipped"
