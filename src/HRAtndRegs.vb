@@ -491,8 +491,8 @@ Public Class HRAtndRegs
                 Continue For
             Else
                 DataGridView1.Rows.Item(crcnt).Cells("atndtypecode").Value = "P"
-                DataGridView1.Rows.Item(crcnt).Cells("timeout").Value = "11:00"
-                DataGridView1.Rows.Item(crcnt).Cells("timein").Value = "20:00"
+                DataGridView1.Rows.Item(crcnt).Cells("timeout").Value = "20:00"
+                DataGridView1.Rows.Item(crcnt).Cells("timein").Value = "11:00"
             End If
         Next
         DataGridView1.Update()

@@ -142,7 +142,7 @@ Public Class HRAtndRegsTests
 
     <Fact>
     Public Sub MarkAllPresentKeepsWeekdayOffAndSundays()
-        Assert.Equal({"O 09:00 11:00", "P 20:00 11:00", "O  "}, MarkMarch("MarkPresent"))
+        Assert.Equal({"O 09:00 11:00", "P 11:00 20:00", "O  "}, MarkMarch("MarkPresent"))
     End Sub
 
     <Fact>
