@@ -399,8 +399,10 @@ Public Class HRAtndRegs
         ' Each statement runs on its own. If a later statement fails, the days already written
         ' keep their new values and the remaining days stay cancelled.
         mErrMessage = exec_sql(dsnCompType, dsnCompStr, mQuery)
-        ' If the cancel step fails, the save stops with no message.
+        ' If the cancel step fails, the save stops and shows why.
         If Len(Trim(mErrMessage)) > 0 Then
+            txtMessage.Text = mErrMessage
+            MsgBox("Saving Failed..." & Trim(txtMessage.Text), MsgBoxStyle.OkOnly)
             Exit Sub
         End If
 
@@ -453,6 +455,8 @@ Public Class HRAtndRegs
             End If
 
         Next
+        ' The failing statement's error, if any, is shown in the status label.
+        txtMessage.Text = mErrMessage
         ' Any text in the status label is counted as a failure.
         If Len(Trim(txtMessage.Text)) > 0 Then sIsErrors += 1
 

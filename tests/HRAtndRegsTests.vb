@@ -184,6 +184,13 @@ Public Class HRAtndRegsTests
         OpenMonth(101, 5, 2025)
         Grid.Rows(0).Cells("timein").Value = New String("9"c, 30)
         Assert.StartsWith("Saving Failed...", Save())
+        ' The step that cancels the month's saved rows is refused too.
+        Assert.Equal("", exec_sql(dsnCompType, dsnCompStr, "rename table HRTran to HRTran_off"))
+        Try
+            Assert.StartsWith("Saving Failed...", Save())
+        Finally
+            exec_sql(dsnCompType, dsnCompStr, "rename table HRTran_off to HRTran")
+        End Try
     End Sub
 
     <Fact>
