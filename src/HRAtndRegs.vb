@@ -55,7 +55,7 @@ Public Class HRAtndRegs
     ''' The version in the title is read from this assembly's file in sComponentpath. If that file
     ''' is missing, the title shows "Ver." with no number.
     ''' </summary>
-    Private Sub HREmp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub HRAtndRegs_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim FileVerInfo As Object
         Dim sFileVersion As String = ""
 
@@ -116,7 +116,7 @@ Public Class HRAtndRegs
     ''' <summary>
     ''' Rebuilds the employee list. Rebuilding the columns also empties the attendance grid.
     ''' </summary>
-    Private Sub cmdRefr_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnRefresh.Click
+    Private Sub btnRefresh_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btnRefresh.Click
         ShowGridView()
         SetupGridView()
     End Sub
@@ -317,7 +317,7 @@ Public Class HRAtndRegs
     Private Sub PopulateDataGridView()
         Dim rsTrans As DataTable
         Dim cntr As Integer
-        Dim edesc As String
+        Dim matndtypecode As String
         Dim mdte As Date
         Dim newrow As String()
 
@@ -343,16 +343,16 @@ Public Class HRAtndRegs
 
         For cntr = 0 To rsTrans.Rows.Count - 1
             If Not IsDBNull(rsTrans.Rows(cntr).Item("perddate")) Then
-                edesc = IIf(IsDBNull(rsTrans.Rows(cntr).Item("atndtypecode")), "", rsTrans.Rows(cntr).Item("atndtypecode"))
+                matndtypecode = IIf(IsDBNull(rsTrans.Rows(cntr).Item("atndtypecode")), "", rsTrans.Rows(cntr).Item("atndtypecode"))
                 mdte = CDate(rsTrans.Rows(cntr).Item("perddate"))
                 ' DayOfWeek names come from the enum and do not depend on culture, so only Sunday
                 ' contains "SUN". Sundays always show "O", whatever code was saved.
                 If mdte.DayOfWeek.ToString.ToUpper.Contains("SUN") Then
-                    edesc = "O"
+                    matndtypecode = "O"
                 End If
                 ' The serial starts at 1 and counts only rows that have a date.
                 mtranno = mtranno + 1
-                newrow = New String() {mtranno, IIf(IsDBNull(rsTrans.Rows(cntr).Item("perddate")) = True, "", rsTrans.Rows(cntr).Item("perddate")), edesc _
+                newrow = New String() {mtranno, IIf(IsDBNull(rsTrans.Rows(cntr).Item("perddate")) = True, "", rsTrans.Rows(cntr).Item("perddate")), matndtypecode _
                                        , IIf(IsDBNull(rsTrans.Rows(cntr).Item("timein")) = True, "", rsTrans.Rows(cntr).Item("timein")) _
                                        , "" _
                                        , IIf(IsDBNull(rsTrans.Rows(cntr).Item("timeout")) = True, "", rsTrans.Rows(cntr).Item("timeout")) _
