@@ -34,7 +34,7 @@ Public Class HRAtndRegs
         Select Case key
             Case Keys.Enter
                 Dim s As String
-                s = ActiveControl.GetType().Name.Trim.ToString.ToUpper
+                s = ActiveControl.GetType().Name.ToUpper
                 If s = "TextBox".ToUpper Then
                     SendKeys.Send("{tab}")
                     Return True
@@ -56,7 +56,7 @@ Public Class HRAtndRegs
     ''' is missing, the title shows "Ver." with no number.
     ''' </summary>
     Private Sub HRAtndRegs_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim FileVerInfo As Object
+        Dim FileVerInfo As FileVersionInfo
         Dim sFileVersion As String = ""
 
         Dim dll_name As String
@@ -138,7 +138,6 @@ Public Class HRAtndRegs
         End If
         mFindQuery += "order by a.empcode "
 
-        dtFindHelpData = New DataTable("FindHelpData")
         dtFindHelpData = getdata(dsnCompType, dsnCompStr, mFindQuery)
         GridFind.DataSource = dtFindHelpData.DefaultView
         SetupGridFindView()
@@ -378,11 +377,10 @@ Public Class HRAtndRegs
     Private Sub cmdsav_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdSav.Click
         Dim mdocdate As DateTime
         Dim crcnt As Integer
-        Dim mResponse As VariantType
         sIsErrors = 0
 
         If sIsErrors <= 0 And Val(yearid.Text) <= 0 Or Val(monthds.SelectedValue) <= 0 Or Val(empcode.Text) <= 0 Then
-            mResponse = MsgBox("Invalid Month/Year or Employee selected/entered!", MsgBoxStyle.OkOnly, "WARNING")
+            MsgBox("Invalid Month/Year or Employee selected/entered!", MsgBoxStyle.OkOnly, "WARNING")
             sIsErrors += 1
         End If
 
