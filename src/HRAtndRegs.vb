@@ -344,9 +344,8 @@ Public Class HRAtndRegs
             If Not IsDBNull(rsTrans.Rows(cntr).Item("perddate")) Then
                 matndtypecode = IIf(IsDBNull(rsTrans.Rows(cntr).Item("atndtypecode")), "", rsTrans.Rows(cntr).Item("atndtypecode"))
                 mdte = CDate(rsTrans.Rows(cntr).Item("perddate"))
-                ' DayOfWeek names come from the enum and do not depend on culture, so only Sunday
-                ' contains "SUN". Sundays always show "O", whatever code was saved.
-                If mdte.DayOfWeek.ToString.ToUpper.Contains("SUN") Then
+                ' Sundays always show "O", whatever code was saved.
+                If mdte.DayOfWeek = DayOfWeek.Sunday Then
                     matndtypecode = "O"
                 End If
                 ' The serial starts at 1 and counts only rows that have a date.
@@ -485,7 +484,7 @@ Public Class HRAtndRegs
 
             If IsDBNull(DataGridView1.Rows.Item(crcnt).Cells("perddate").Value) = True Then Continue For
             mdte = DataGridView1.Rows.Item(crcnt).Cells("perddate").Value
-            If mdte.DayOfWeek.ToString.ToUpper = "SUNDAY" Then
+            If mdte.DayOfWeek = DayOfWeek.Sunday Then
                 DataGridView1.Rows.Item(crcnt).Cells("atndtypecode").Value = "O"
                 DataGridView1.Rows.Item(crcnt).Cells("timeout").Value = ""
                 DataGridView1.Rows.Item(crcnt).Cells("timein").Value = ""
@@ -508,7 +507,7 @@ Public Class HRAtndRegs
         For crcnt = 0 To DataGridView1.Rows.Count - 1
             If IsDBNull(DataGridView1.Rows.Item(crcnt).Cells("perddate").Value) = True Then Continue For
             mdte = DataGridView1.Rows.Item(crcnt).Cells("perddate").Value
-            If mdte.DayOfWeek.ToString.ToUpper = "SUNDAY" Then
+            If mdte.DayOfWeek = DayOfWeek.Sunday Then
                 DataGridView1.Rows.Item(crcnt).Cells("atndtypecode").Value = "O"
                 DataGridView1.Rows.Item(crcnt).Cells("timeout").Value = ""
                 DataGridView1.Rows.Item(crcnt).Cells("timein").Value = ""
@@ -530,7 +529,7 @@ Public Class HRAtndRegs
         For crcnt = 0 To DataGridView1.Rows.Count - 1
             If IsDBNull(DataGridView1.Rows.Item(crcnt).Cells("perddate").Value) = True Then Continue For
             mdte = DataGridView1.Rows.Item(crcnt).Cells("perddate").Value
-            If mdte.DayOfWeek.ToString.ToUpper = "SUNDAY" Then
+            If mdte.DayOfWeek = DayOfWeek.Sunday Then
                 DataGridView1.Rows.Item(crcnt).Cells("atndtypecode").Value = "O"
                 DataGridView1.Rows.Item(crcnt).Cells("timeout").Value = ""
                 DataGridView1.Rows.Item(crcnt).Cells("timein").Value = ""
